@@ -105,13 +105,11 @@ Public Class Form1
             availableDevices.Clear()
             Cmb_Devices.Items.Clear()
 
-            Dim deviceManagerType As Type
             Dim deviceManager As Object
 
             ' Create the WIA.DeviceManager COM object.
             Try
-                deviceManagerType = Type.GetTypeFromProgID("WIA.DeviceManager")
-                deviceManager = Activator.CreateInstance(deviceManagerType)
+                deviceManager = CreateObject("WIA.DeviceManager")
             Catch ex As Exception
                 Throw New Exception("Failed creating WIA.DeviceManager: " & RootError(ex))
             End Try
@@ -578,8 +576,8 @@ Public Class Form1
             Return
         End If
 
-        Dim vw As Integer = Me.grpPreview.ClientSize.Width
-        Dim vh As Integer = Me.grpPreview.ClientSize.Height
+        Dim vw As Integer = Me.pnl_view.ClientSize.Width
+        Dim vh As Integer = Me.pnl_view.ClientSize.Height
 
         ' A minimised form gives a zero client size, and nothing is resized then.
         If vw <= 0 OrElse vh <= 0 Then
