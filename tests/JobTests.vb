@@ -194,7 +194,7 @@ Public Class BrowseTests
                     If dialog Is Nothing Then Return
                     timer.Stop()
                     ' Mono's tree offers only folders under the Desktop: the folder is chosen on the dialog itself.
-                    Dim browser As Object = dialog.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+                    Dim browser As Object = dialog.GetType().GetField("owner", Hidden).GetValue(dialog)
                     CType(browser, FolderBrowserDialog).SelectedPath = picked
                     dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = "OK").PerformClick()
                 End Sub

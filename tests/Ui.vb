@@ -5,7 +5,7 @@ Imports System.Reflection
 ' Opens the main window as the start does, on scanners folders that the tests make, and answers
 ' the message boxes that a job shows.
 Module Ui
-    Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    Friend Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     ' Runs a job, closing each message box that it shows; gives their texts.
     Function Answer(ByVal job As Action) As List(Of String)
