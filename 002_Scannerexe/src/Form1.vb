@@ -270,7 +270,9 @@ Public Class Form1
                     End Using
                 End Using
 
-                pageImg = ApplyImageAdjustments(pageImg)
+                Using unadjusted As Image = pageImg
+                    pageImg = ApplyImageAdjustments(unadjusted)
+                End Using
                 scannedPages.Add(pageImg)
 
                 pageIndex += 1
@@ -380,6 +382,8 @@ Public Class Form1
         Using g As Graphics = Graphics.FromImage(output)
             g.DrawImage(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height), 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel, attributes)
         End Using
+        bmp.Dispose()
+        attributes.Dispose()
 
         Return output
     End Function
