@@ -26,7 +26,7 @@ Partial Class Form1
         Me.Lbl_sub = New System.Windows.Forms.Label
         Me.Lbl_header = New System.Windows.Forms.Label
         Me.Pnl_Progress = New System.Windows.Forms.Panel
-        Me.Prgbr_1 = New System.Windows.Forms.ProgressBar
+        Me.Prgbr_Scan = New System.Windows.Forms.ProgressBar
         Me.Lbl_Status = New System.Windows.Forms.Label
         Me.Panel3 = New System.Windows.Forms.Panel
         Me.Grp_Settings = New System.Windows.Forms.GroupBox
@@ -104,7 +104,7 @@ Partial Class Form1
         'Pnl_Progress
         '
         Me.Pnl_Progress.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(244, Byte), Integer), CType(CType(246, Byte), Integer))
-        Me.Pnl_Progress.Controls.Add(Me.Prgbr_1)
+        Me.Pnl_Progress.Controls.Add(Me.Prgbr_Scan)
         Me.Pnl_Progress.Controls.Add(Me.Lbl_Status)
         Me.Pnl_Progress.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.Pnl_Progress.Location = New System.Drawing.Point(0, 912)
@@ -112,12 +112,12 @@ Partial Class Form1
         Me.Pnl_Progress.Size = New System.Drawing.Size(1355, 72)
         Me.Pnl_Progress.TabIndex = 1
         '
-        'Prgbr_1
+        'Prgbr_Scan
         '
-        Me.Prgbr_1.Location = New System.Drawing.Point(45, 48)
-        Me.Prgbr_1.Name = "Prgbr_1"
-        Me.Prgbr_1.Size = New System.Drawing.Size(937, 10)
-        Me.Prgbr_1.TabIndex = 1
+        Me.Prgbr_Scan.Location = New System.Drawing.Point(45, 48)
+        Me.Prgbr_Scan.Name = "Prgbr_Scan"
+        Me.Prgbr_Scan.Size = New System.Drawing.Size(937, 10)
+        Me.Prgbr_Scan.TabIndex = 1
         '
         'Lbl_Status
         '
@@ -449,7 +449,7 @@ Partial Class Form1
     Friend WithEvents Pnl_Progress As System.Windows.Forms.Panel
     Friend WithEvents Lbl_Status As System.Windows.Forms.Label
     Friend WithEvents Panel3 As System.Windows.Forms.Panel
-    Friend WithEvents Prgbr_1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents Prgbr_Scan As System.Windows.Forms.ProgressBar
     Friend WithEvents Grp_Settings As System.Windows.Forms.GroupBox
     Friend WithEvents Cmb_Devices As System.Windows.Forms.ComboBox
     Friend WithEvents Lbl_Device As System.Windows.Forms.Label

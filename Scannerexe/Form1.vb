@@ -193,7 +193,7 @@ Public Class Form1
 
         Try
             UpdateStatus("Scanning...")
-            Prgbr_1.Value = 5
+            Prgbr_Scan.Value = 5
 
             ' Relies on availableDevices and Cmb_Devices sharing the same order.
             Dim device As Object = availableDevices(Cmb_Devices.SelectedIndex)
@@ -277,7 +277,7 @@ Public Class Form1
 
                 pageIndex += 1
                 ' Progress runs 25, 40, 55, 70, 85 for pages 1–5 and stays at 90 from page 6 on.
-                Prgbr_1.Value = Math.Min(10 + pageIndex * 15, 90)
+                Prgbr_Scan.Value = Math.Min(10 + pageIndex * 15, 90)
                 UpdateStatus(String.Format("Scanned page {0}...", pageIndex))
 
                 ' Without the feeder (flatbed), there is nothing more to pull after one page.
@@ -313,11 +313,11 @@ Public Class Form1
                 End If
             End If
 
-            Prgbr_1.Value = 100
+            Prgbr_Scan.Value = 100
         Catch ex As Exception
             MessageBox.Show("Scan error: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             UpdateStatus("Scan failed")
-            Prgbr_1.Value = 0
+            Prgbr_Scan.Value = 0
         End Try
     End Sub
 
@@ -499,7 +499,7 @@ Public Class Form1
         Next
         scannedPages.Clear()
         scannedImage = Nothing
-        Prgbr_1.Value = 0
+        Prgbr_Scan.Value = 0
         UpdateStatus("Cleared")
     End Sub
 
