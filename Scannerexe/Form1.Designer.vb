@@ -28,7 +28,7 @@ Partial Class Form1
         Me.Pnl_Progress = New System.Windows.Forms.Panel
         Me.Prgbr_Scan = New System.Windows.Forms.ProgressBar
         Me.Lbl_Status = New System.Windows.Forms.Label
-        Me.Panel3 = New System.Windows.Forms.Panel
+        Me.Pnl_Divider = New System.Windows.Forms.Panel
         Me.Grp_Settings = New System.Windows.Forms.GroupBox
         Me.Chk_AutoSave = New System.Windows.Forms.CheckBox
         Me.Btn_Browse = New System.Windows.Forms.Button
@@ -129,14 +129,14 @@ Partial Class Form1
         Me.Lbl_Status.TabIndex = 0
         Me.Lbl_Status.Text = "Ready"
         '
-        'Panel3
+        'Pnl_Divider
         '
-        Me.Panel3.BackColor = System.Drawing.Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(232, Byte), Integer), CType(CType(240, Byte), Integer))
-        Me.Panel3.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.Panel3.Location = New System.Drawing.Point(0, 911)
-        Me.Panel3.Name = "Panel3"
-        Me.Panel3.Size = New System.Drawing.Size(1355, 1)
-        Me.Panel3.TabIndex = 2
+        Me.Pnl_Divider.BackColor = System.Drawing.Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(232, Byte), Integer), CType(CType(240, Byte), Integer))
+        Me.Pnl_Divider.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Pnl_Divider.Location = New System.Drawing.Point(0, 911)
+        Me.Pnl_Divider.Name = "Pnl_Divider"
+        Me.Pnl_Divider.Size = New System.Drawing.Size(1355, 1)
+        Me.Pnl_Divider.TabIndex = 2
         '
         'Grp_Settings
         '
@@ -421,7 +421,7 @@ Partial Class Form1
         Me.Controls.Add(Me.grpPreview)
         Me.Controls.Add(Me.Grp_Actions)
         Me.Controls.Add(Me.Grp_Settings)
-        Me.Controls.Add(Me.Panel3)
+        Me.Controls.Add(Me.Pnl_Divider)
         Me.Controls.Add(Me.Pnl_Progress)
         Me.Controls.Add(Me.Pnl_Header)
         Me.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -448,7 +448,7 @@ Partial Class Form1
     Friend WithEvents Lbl_header As System.Windows.Forms.Label
     Friend WithEvents Pnl_Progress As System.Windows.Forms.Panel
     Friend WithEvents Lbl_Status As System.Windows.Forms.Label
-    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Pnl_Divider As System.Windows.Forms.Panel
     Friend WithEvents Prgbr_Scan As System.Windows.Forms.ProgressBar
     Friend WithEvents Grp_Settings As System.Windows.Forms.GroupBox
     Friend WithEvents Cmb_Devices As System.Windows.Forms.ComboBox
