@@ -71,11 +71,8 @@ Public Class Form1
         If com Is Nothing Then Return False
 
         ' WIA_ERROR_PAPER_EMPTY (0x80210003), used when the document feeder has no pages left.
-        Dim bytes As Byte() = BitConverter.GetBytes(&H80210003UI)
-        ' GetBytes/ToInt32 reinterprets the unsigned bits as a signed Integer to match
-        ' COMException.HResult. A plain CInt of 0x80210003 would overflow.
-        Dim expected As Integer = BitConverter.ToInt32(bytes, 0)
-        Return com.HResult = expected
+        ' The hex literal is an Integer with these bits, as COMException.HResult is.
+        Return com.HResult = &H80210003
     End Function
 
     Private Function GetDeviceName(ByVal devInfo As Object) As String
