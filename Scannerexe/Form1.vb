@@ -193,12 +193,12 @@ Public Class Form1
             Prgbr_Scan.Value = 5
 
             ' Relies on availableDevices and Cmb_Devices sharing the same order.
-            Dim device As Object = availableDevices(Cmb_Devices.SelectedIndex)
+            Dim deviceInfo As Object = availableDevices(Cmb_Devices.SelectedIndex)
 
             ' Connect to the device that Transfer() acts on.
             Dim dev As Object
             Try
-                dev = device.GetType().InvokeMember("Connect", Reflection.BindingFlags.InvokeMethod, Nothing, device, Nothing)
+                dev = deviceInfo.GetType().InvokeMember("Connect", Reflection.BindingFlags.InvokeMethod, Nothing, deviceInfo, Nothing)
             Catch ex As Exception
                 Throw New Exception("Failed connecting to the device: " & RootError(ex))
             End Try
