@@ -279,7 +279,6 @@ Public Class Form1
 
                 ' Without the feeder (flatbed), there is nothing more to pull after one page.
                 If Not useFeeder Then
-                    ' Without the feeder only one page is taken.
                     keepGoing = False
                 End If
             End While
